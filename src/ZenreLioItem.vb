@@ -1,7 +1,5 @@
 Imports ARBOControls.PPC.SliderList
 
-Public Delegate Sub ItemClicked(ByVal sender As Object)
-
 ''' <summary>
 ''' One tile in the slider list that shows the whole section menu as a single picture. The
 ''' shared arrays are indexed by section number 0 to 8, and that index is the value reported in
@@ -18,8 +16,8 @@ Public Class ZenreLioItem
     Public section As Integer
     Public scaleFactor As Double
 
-    Private _top As Integer
-    Private sz As Size
+    Protected _top As Integer
+    Protected sz As Size
 
     ''' <summary>
     ''' imageArr and imageClickedArr must stay in the same order, because index n of each is the
@@ -33,6 +31,10 @@ Public Class ZenreLioItem
 
     Public Shared itemWidth As Integer
     Public Shared spacer As Integer
+
+    Public Sub New(ByVal list As SliderList)
+        MyBase.New(list)
+    End Sub
 
     Shared Sub New()
         ReDim imageArr(8)
@@ -126,7 +128,11 @@ Public Class ZenreLioItem
     End Sub
 
     Public Overrides Sub Paint(ByVal G As System.Drawing.Graphics, ByVal Top As Integer, ByVal Width As Integer)
-
+        ' Records where the menu is painted (its top, the list's width, the picture's bounds) for
+        ' Click to hit-test against.
+        _top = Top
+        sz = New Size(Width, Picture.Height)
+        ThumbRect = New Rectangle(Math.Max(0, (Width - Picture.Width) \ 2), Top, Picture.Width, Picture.Height)
         MyBase.Paint(G, Top, Width)
 
     End Sub
@@ -190,9 +196,9 @@ End Class
 Public Class ZenreLioItemQVGA
     Inherits ZenreLioItem
 
-
-    Private _top As Integer
-    Private sz As Size
+    Public Sub New(ByVal list As SliderList)
+        MyBase.New(list)
+    End Sub
 
     Public Overrides Sub Click(ByVal Position As System.Drawing.Point)
         ThumbRect.ToString()

@@ -1,0 +1,110 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' The program builds and starts: the offline goodbye, settings that persist, the device id and
+''' the menu picture.
+''' </summary>
+Public Class StartTests
+
+    Public Sub New()
+        FreshStart()
+    End Sub
+
+    <Fact>
+    Public Sub StartWithNoServiceAndNoOfflineSyncSaysGoodbyeAndEnds()
+        ' The program's own entry point, given an address where no service answers.
+        Global.TelviRix.My.MyApplication.Main(New String() {"http://127.0.0.1:9/"})
+
+        Assert.Equal(New String() {"You are currently offline and do not have offline sync enabled. Good bye!"}, ShownTexts())
+        Assert.Equal(0, Application.OpenForms.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAndReadArticlesComeBackAfterARestart()
+        settingsFile.loadSettings()
+        settingsFile.fontSize = 12
+        settingsFile.syncAll = True
+        settingsFile.showImages = False
+        settingsFile.syncImages = True
+        settingsFile.haveSchema = True
+        settingsFile.perPage = 25
+        settingsFile.lastSync = New DateTime(2026, 12, 1, 8, 30, 15)
+        settingsFile.syncStart = New DateTime(2026, 12, 2, 9, 0, 0)
+        settingsFile.syncEnd = New DateTime(2026, 12, 2, 9, 5, 30)
+        settingsFile.saveSettings()
+        settingsFile.loadReadArticles()
+        settingsFile.readArticle("http://news.example/it's/STIStory_1.html")
+        settingsFile.saveReadArticles()
+
+        Restart()
+        settingsFile.loadSettings()
+        settingsFile.loadReadArticles()
+
+        Assert.True(File.Exists(SettingsDir & Global.TelviRix.My.Resources.settingsFilename))
+        Assert.Equal(12, settingsFile.fontSize)
+        Assert.True(settingsFile.syncAll)
+        Assert.False(settingsFile.showImages)
+        Assert.True(settingsFile.syncImages)
+        Assert.True(settingsFile.haveSchema)
+        Assert.Equal(25, settingsFile.perPage)
+        Assert.Equal(New DateTime(2026, 12, 1, 8, 30, 15), settingsFile.lastSync)
+        Assert.Equal(New DateTime(2026, 12, 2, 9, 0, 0), settingsFile.syncStart)
+        Assert.Equal(New DateTime(2026, 12, 2, 9, 5, 30), settingsFile.syncEnd)
+        Assert.True(settingsFile.isReadArticle("http://news.example/it's/STIStory_1.html"))
+        Assert.False(settingsFile.isReadArticle("http://news.example/it's/STIStory_2.html"))
+    End Sub
+
+    <Fact>
+    Public Sub AnOlderSettingsVersionIsRewrittenUnderTheCurrentOneKeepingItsValues()
+        settingsFile.loadSettings()
+        settingsFile.perPage = 50
+        settingsFile.saveSettings()
+        Dim path As String = SettingsDir & Global.TelviRix.My.Resources.settingsFilename
+        Dim older As String = Regex.Replace(File.ReadAllText(path), "(<name>settingsVER</name>\s*<value>)3<", "${1}2<")
+        File.WriteAllText(path, older)
+
+        Restart()
+        settingsFile.loadSettings()
+
+        Assert.Equal(3, settingsFile.settingsVER)
+        Assert.Equal(50, settingsFile.perPage)
+        Assert.Matches("<name>settingsVER</name>\s*<value>3<", File.ReadAllText(path))
+    End Sub
+
+    <Fact>
+    Public Sub TheGenericDeviceKeepsItsIdAcrossSavesAndStarts()
+        settingsFile.loadSettings()
+        Dim id As String = settingsFile.deviceGUID
+
+        Assert.Equal("GENERIC DEVICE", settingsFile.deviceModel)
+        Assert.True(Guid.TryParse(id, Nothing))
+        settingsFile.saveSettings()
+        Assert.Equal(id, settingsFile.deviceGUID)
+
+        Restart()
+        settingsFile.loadSettings()
+        settingsFile.saveSettings()
+        Assert.Equal(id, settingsFile.deviceGUID)
+    End Sub
+
+    <Fact>
+    Public Sub TheMenuLaysOutNineTilesWithThePressedOneDown()
+        Dim menu As Bitmap = CType(ZenreLioItem.reconstructMenu(3), Bitmap)
+        Dim normal As Color = Global.TelviRix.My.Resources.sect_world.GetPixel(0, 0)
+        Dim pressed As Color = Global.TelviRix.My.Resources.sect_seasia_down.GetPixel(0, 0)
+        Dim corners As Point() = {New Point(10, 10), New Point(180, 10), New Point(10, 180), New Point(10, 350), New Point(180, 350), New Point(10, 520), New Point(180, 520), New Point(10, 690), New Point(180, 690)}
+
+        Assert.Equal(New Size(350, 860), menu.Size)
+        For ct As Integer = 0 To 8
+            Assert.Equal(corners(ct), New Point(ZenreLioItem.itemXYArr(ct, 0), ZenreLioItem.itemXYArr(ct, 1)))
+            Dim expected As Color = If(ct = 3, pressed, normal)
+            Assert.Equal(expected.ToArgb(), menu.GetPixel(corners(ct).X + 1, corners(ct).Y + 1).ToArgb())
+        Next
+        ' The wide singapore tile fills its row; the gaps show the menu's background.
+        Assert.Equal(normal.ToArgb(), menu.GetPixel(320, 300).ToArgb())
+        Assert.Equal(Color.FromArgb(29, 29, 29).ToArgb(), menu.GetPixel(175, 100).ToArgb())
+        Assert.Equal(normal.ToArgb(), CType(ZenreLioItem.reconstructMenu(-1), Bitmap).GetPixel(11, 351).ToArgb())
+    End Sub
+
+End Class
