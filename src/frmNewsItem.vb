@@ -241,7 +241,9 @@ Public Class frmNewsItem
                 response.Close()
                 ' Saved as JPEG whatever the source format, under the name the cache check above
                 ' looks for.
-                imgImg.Save(CacheFile, Imaging.ImageFormat.Jpeg)
+                Using fs As New IO.FileStream(CacheFile, IO.FileMode.Create)
+                    imgImg.Save(fs, Imaging.ImageFormat.Jpeg)
+                End Using
 
                 imgRes = 0
             Catch ex As Exception
@@ -412,7 +414,7 @@ Public Class frmNewsItem
         ' The question is in the caption and the message body is empty.
         Dim retAns As Int32 = MessageBox.Show("", "Open link in Browser?", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1)
         If retAns = DialogResult.Yes Then
-            Process.Start(storyURL, "")
+            Process.Start("xdg-open", storyURL)
         End If
     End Sub
 

@@ -101,7 +101,7 @@ Public Class frmSplash
             Cursor.Hide()
             Cursor.Current = Cursors.Default
 
-            Process.Start(My.Resources.filename, "")
+            Process.Start("xdg-open", My.Resources.filename)
         Else
             MessageBox.Show("Good bye.")
         End If
@@ -297,7 +297,9 @@ Public Class frmSplash
                         Dim bm As New Bitmap(rep.GetResponseStream())
                         rep.Close()
 
-                        bm.Save(path, Imaging.ImageFormat.Jpeg)
+                        Using fs As New FileStream(path, FileMode.Create)
+                            bm.Save(fs, Imaging.ImageFormat.Jpeg)
+                        End Using
 
                     Catch ex As Exception
 

@@ -6,15 +6,12 @@ Imports System.Text.RegularExpressions
 ''' the menu picture.
 ''' </summary>
 Public Class StartTests
-
-    Public Sub New()
-        FreshStart()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub StartWithNoServiceAndNoOfflineSyncSaysGoodbyeAndEnds()
         ' The program's own entry point, given an address where no service answers.
-        Global.TelviRix.My.MyApplication.Main(New String() {"http://127.0.0.1:9/"})
+        RunProgram("http://127.0.0.1:9/")
 
         Assert.Equal(New String() {"You are currently offline and do not have offline sync enabled. Good bye!"}, ShownTexts())
         Assert.Equal(0, Application.OpenForms.Count)

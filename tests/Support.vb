@@ -22,25 +22,30 @@ Friend Module Support
     ''' </summary>
     Public Answer As DialogResult = DialogResult.OK
 
-    Private WithEvents answerer As System.Windows.Forms.Timer
+    Private answerer As Threading.Timer
 
     ''' <summary>
     ''' Puts the program back as it is before its first start: no settings folder, no cache, no
     ''' storage card, and settingsFile's values at their defaults.
     ''' </summary>
     Public Sub FreshStart()
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            f.Dispose()
-        Next
         If Directory.Exists(SettingsDir) Then Directory.Delete(SettingsDir, True)
         If Directory.Exists("\Storage Card") Then Directory.Delete("\Storage Card", True)
         Restart()
         Shown.Clear()
         Answer = DialogResult.OK
-        If answerer Is Nothing Then
-            answerer = New System.Windows.Forms.Timer With {.Interval = 20}
-            answerer.Start()
-        End If
+        If answerer Is Nothing Then answerer = New Threading.Timer(AddressOf AnswerMessageBoxes, Nothing, 20, 20)
+    End Sub
+
+    ''' <summary>
+    ''' Ends what a test started of the program on the tests' thread: its forms and their timers.
+    ''' </summary>
+    Public Sub EndProgram()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If TypeOf f Is frmSplash Then CType(f, frmSplash).tmrLoad.Stop()
+            If TypeOf f Is frmNewsItem Then CType(f, frmNewsItem).tmrImg.Stop()
+            f.Dispose()
+        Next
     End Sub
 
     ''' <summary>
@@ -70,10 +75,9 @@ Friend Module Support
     End Sub
 
     ''' <summary>
-    ''' Runs on the tests' thread whenever it pumps messages, also inside a message box that the
-    ''' tests' thread shows; a box that another thread shows is closed on that thread.
+    ''' Answers each message box that shows, on the thread that shows it.
     ''' </summary>
-    Private Sub answerer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles answerer.Tick
+    Private Sub AnswerMessageBoxes(ByVal state As Object)
         Dim forms As Form()
         Try
             forms = Application.OpenForms.Cast(Of Form).ToArray()
@@ -81,7 +85,7 @@ Friend Module Support
             Return
         End Try
         For Each f As Form In forms
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.Tag Is Nothing Then
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.IsHandleCreated AndAlso f.Visible AndAlso f.Tag Is Nothing Then
                 f.Tag = "answered"
                 Dim text As String = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                 SyncLock Shown
@@ -110,6 +114,40 @@ Friend Module Support
         Loop
         Return condition()
     End Function
+
+    ''' <summary>
+    ''' Runs the program from its entry point, on a thread of its own as a new process would,
+    ''' until it ends; whenever the program pumps messages, <paramref name="act"/> is given the
+    ''' menu while it shows, until act returns True.
+    ''' </summary>
+    Public Sub RunProgram(ByVal url As String, Optional ByVal act As Func(Of frmSections, Boolean) = Nothing)
+        Dim failure As Exception = Nothing
+        Dim program As New Threading.Thread(
+            Sub()
+                Try
+                    Dim watcher As New System.Windows.Forms.Timer With {.Interval = 50}
+                    AddHandler watcher.Tick, Sub()
+                                                 ' The process of a program that has no form left ends; in the tests'
+                                                 ' process only its thread can.
+                                                 If Application.OpenForms.Count = 0 Then Application.ExitThread()
+                                                 Dim menu As frmSections = Application.OpenForms.OfType(Of frmSections).FirstOrDefault(Function(f) f.Visible)
+                                                 If menu IsNot Nothing AndAlso act IsNot Nothing AndAlso act(menu) Then act = Nothing
+                                             End Sub
+                    watcher.Start()
+                    Global.TelviRix.My.MyApplication.Main(New String() {url})
+                    watcher.Dispose()
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        program.SetApartmentState(Threading.ApartmentState.STA)
+        program.Start()
+        If Not program.Join(TimeSpan.FromSeconds(15)) Then
+            Dim d As String = String.Join(" | ", ShownTexts()) & " || forms: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & ":" & f.Visible & ":" & f.IsDisposed & ":" & CStr(f.Tag)))
+            Throw New Exception("the program did not end: " & d)
+        End If
+        If failure IsNot Nothing Then Throw New Exception("the program failed", failure)
+    End Sub
 
     Public Sub Pump(ByVal milliseconds As Integer)
         Dim limit As DateTime = Now.AddMilliseconds(milliseconds)
@@ -142,3 +180,55 @@ Friend Module Support
     End Sub
 
 End Module
+
+''' <summary>
+''' Each test starts from a fresh install and ends whatever it started of the program.
+''' </summary>
+Public MustInherit Class ProgramTest
+    Implements IDisposable
+
+    Public Sub New()
+        FreshStart()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EndProgram()
+    End Sub
+End Class
+
+''' <summary>
+''' A folder that stands for the desktop: the current folder while it lives, with an xdg-open
+''' on the PATH that records what the program hands it.
+''' </summary>
+Friend Class FakeOpener
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "telvirix-desktop-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly oldPath As String = Environment.GetEnvironmentVariable("PATH")
+    Private ReadOnly oldFolder As String = Environment.CurrentDirectory
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        Dim script As String = Path.Combine(Folder, "xdg-open")
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Path.Combine(Folder, "opened") & """" & vbLf)
+        Process.Start("chmod", "+x """ & script & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", Folder & ":" & oldPath)
+        Environment.CurrentDirectory = Folder
+    End Sub
+
+    ''' <summary>
+    ''' What xdg-open was given, once it has had the time to run.
+    ''' </summary>
+    Public Function Opened(ByVal expected As Integer) As String()
+        Dim record As String = Path.Combine(Folder, "opened")
+        PumpUntil(Function() File.Exists(record) AndAlso File.ReadAllLines(record).Length >= expected, 5)
+        If Not File.Exists(record) Then Return New String() {}
+        Return File.ReadAllLines(record)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.CurrentDirectory = oldFolder
+        Environment.SetEnvironmentVariable("PATH", oldPath)
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
