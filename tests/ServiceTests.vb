@@ -8,24 +8,9 @@ Imports System.Web.Services.Protocols
 Public Class ServiceTests
     Inherits ProgramTest
 
-    Private Shared ReadOnly Property Splash As frmSplash
-        Get
-            Return Global.TelviRix.My.MyProject.Forms.frmSplash
-        End Get
-    End Property
-
-    Private Shared Function VisibleMenu() As frmSections
-        Return Application.OpenForms.OfType(Of frmSections).FirstOrDefault(Function(f) f.Visible)
-    End Function
-
-    Private Shared Function Pixel(ByVal image As Image) As Integer
-        If image Is Nothing Then Return 0
-        Return CType(image, Bitmap).GetPixel(0, 0).ToArgb()
-    End Function
-
     ''' <summary>
     ''' An online start with Offline Sync (and Sync Images) on, until the background sync has
-    ''' ended and the program has exited through its off button.
+    ''' ended and saved its end, and the program has exited through its off button.
     ''' </summary>
     Private Shared Function SyncedRun(ByVal service As TestService) As List(Of Integer)
         settingsFile.loadSettings()
@@ -34,15 +19,29 @@ Public Class ServiceTests
         settingsFile.saveSettings()
         Restart()
         Dim icons As New List(Of Integer)
+        Dim ended As Boolean = False
         RunProgram(service.Url, Function(menu)
                                     Dim icon As Integer = Pixel(menu.pbSync.Image)
                                     If icon <> 0 And (icons.Count = 0 OrElse icons.Last() <> icon) Then icons.Add(icon)
-                                    If settingsFile.syncState <> 1 Or icon <> Pixel(Global.TelviRix.My.Resources.conn_synced) Then Return False
-                                    Click(menu.pbExit)
-                                    Return True
+                                    If ended Then
+                                        Click(menu.pbExit)
+                                        Return True
+                                    End If
+                                    ' The sync saves its end last; the exit comes a tick after that.
+                                    ended = settingsFile.syncState = 1 And icon = Pixel(Global.TelviRix.My.Resources.conn_synced) AndAlso SavedSyncEnded()
+                                    Return False
                                 End Function)
         Restart()
         Return icons
+    End Function
+
+    Private Shared Function SavedSyncEnded() As Boolean
+        Try
+            Return settingsFile.reverseparseDATETIME(Saved("syncEnd")) >= settingsFile.reverseparseDATETIME(Saved("syncStart"))
+        Catch ex As Exception
+            ' The file is being written.
+            Return False
+        End Try
     End Function
 
     <Fact>
@@ -61,7 +60,7 @@ Public Class ServiceTests
             Assert.Equal(New Integer() {12, 2, 25, 2, 2, 2, 2, 2, 2}, rows)
             Assert.Equal("Headline 201", firstTitle)
             Assert.Equal(New String() {settingsFile.deviceGUID & vbTab & "GENERIC DEVICE" & vbTab & "1.0"}, File.ReadAllLines(Path.Combine(service.Folder, "devices.txt")))
-            Assert.Empty(ShownTexts())
+            Assert.Empty(Messages())
         End Using
     End Sub
 
@@ -77,15 +76,15 @@ Public Class ServiceTests
 
             Dim question As String = "Upgrade Available!" & vbCrLf & "Version:2.5 now available!." & vbCrLf & vbCrLf & "Download?"
             If answer = DialogResult.Yes Then
-                Assert.Equal(New String() {question}, ShownTexts())
+                Assert.Equal(New String() {question}, Messages())
                 Assert.Equal("update package", File.ReadAllText(Global.TelviRix.My.Resources.filename))
                 Assert.Equal(New String() {Global.TelviRix.My.Resources.filename}, desktop.Opened(1))
             Else
-                Assert.Equal(New String() {question, "Good bye."}, ShownTexts())
+                Assert.Equal(New String() {question, "Good bye."}, Messages())
                 Assert.False(File.Exists(Global.TelviRix.My.Resources.filename))
                 Assert.Empty(desktop.Opened(0))
             End If
-            Assert.Null(VisibleMenu())
+            Assert.Null(Shown(Of frmSections)())
         End Using
     End Sub
 
@@ -96,9 +95,9 @@ Public Class ServiceTests
             Splash.ST.Url = service.Url
             Splash.Show()
 
-            Assert.True(PumpUntil(Function() ShownTexts().Length = 1 And Not Splash.Visible))
-            Assert.Equal("Its time for an upgrade!" & vbCrLf & "Version2.5 is now available from Windows MarketPlace. Please update!", ShownTexts()(0))
-            Assert.Null(VisibleMenu())
+            Assert.True(PumpUntil(Function() Messages().Length = 1 And Not Splash.Visible))
+            Assert.Equal("Its time for an upgrade!" & vbCrLf & "Version2.5 is now available from Windows MarketPlace. Please update!", Messages()(0))
+            Assert.Null(Shown(Of frmSections)())
         End Using
     End Sub
 
@@ -114,10 +113,10 @@ Public Class ServiceTests
                 For n As Integer = 1 To If(section = 0, 12, If(section = 2, 25, 2))
                     Dim id As String = TestService.StoryId(section, n)
                     Assert.True(File.Exists(cache & "s" & id), id)
-                    Assert.Equal(n Mod 2 = 0, File.Exists(cache & "s" & id & ".jpg"))
+                    Assert.True((n Mod 2 = 0) = File.Exists(cache & "s" & id & ".jpg"), id & ".jpg")
                 Next
             Next
-            Dim frames As Integer() = {Global.TelviRix.My.Resources.conn_sync1, Global.TelviRix.My.Resources.conn_sync2}.Select(AddressOf Pixel).ToArray()
+            Dim frames As Integer() = {Global.TelviRix.My.Resources.conn_sync1, Global.TelviRix.My.Resources.conn_sync2}.Select(Function(i) Pixel(i)).ToArray()
             Assert.Subset(New HashSet(Of Integer)(icons), New HashSet(Of Integer)(frames))
             Assert.Equal(Pixel(Global.TelviRix.My.Resources.conn_synced), icons.Last())
 
@@ -139,11 +138,11 @@ Public Class ServiceTests
             Splash.Show()
 
             ' The headlines come from the cache, 25 of singapore's among them.
-            Assert.True(PumpUntil(Function() VisibleMenu() IsNot Nothing AndAlso Splash.rssDTs(2) IsNot Nothing AndAlso Splash.rssDTs(2).Rows.Count = 25))
-            Assert.Equal(New String() {"You are currently offline. Opening synced articles"}, ShownTexts())
+            Assert.True(PumpUntil(Function() Shown(Of frmSections)() IsNot Nothing AndAlso Splash.rssDTs(2) IsNot Nothing AndAlso Splash.rssDTs(2).Rows.Count = 25))
+            Assert.Equal(New String() {"You are currently offline. Opening synced articles"}, Messages())
             Assert.True(settingsFile.offline)
             Assert.Equal(TestService.Link(2, 25), CStr(Splash.rssDTs(2).Rows(24)(1)))
-            Assert.True(PumpUntil(Function() Pixel(VisibleMenu().pbSync.Image) = Pixel(Global.TelviRix.My.Resources.conn_offline)))
+            Assert.True(PumpUntil(Function() Pixel(Shown(Of frmSections)().pbSync.Image) = Pixel(Global.TelviRix.My.Resources.conn_offline)))
         End Using
     End Sub
 
@@ -156,7 +155,7 @@ Public Class ServiceTests
 
         RunProgram("http://127.0.0.1:9/")
 
-        Assert.Equal(New String() {"You are currently offline. You do not have stories that were synced beforehand. Good bye!"}, ShownTexts())
+        Assert.Equal(New String() {"You are currently offline. You do not have stories that were synced beforehand. Good bye!"}, Messages())
         Assert.Equal(0, Application.OpenForms.Count)
     End Sub
 

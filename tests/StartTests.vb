@@ -13,7 +13,7 @@ Public Class StartTests
         ' The program's own entry point, given an address where no service answers.
         RunProgram("http://127.0.0.1:9/")
 
-        Assert.Equal(New String() {"You are currently offline and do not have offline sync enabled. Good bye!"}, ShownTexts())
+        Assert.Equal(New String() {"You are currently offline and do not have offline sync enabled. Good bye!"}, Messages())
         Assert.Equal(0, Application.OpenForms.Count)
     End Sub
 

@@ -16,7 +16,7 @@ Friend Module Support
     ''' <summary>
     ''' Each message box shown: its caption, a newline, then its text.
     ''' </summary>
-    Public ReadOnly Shown As New List(Of String)
+    Public ReadOnly MessageBoxes As New List(Of String)
     ''' <summary>
     ''' How the next message boxes are answered.
     ''' </summary>
@@ -32,7 +32,7 @@ Friend Module Support
         If Directory.Exists(SettingsDir) Then Directory.Delete(SettingsDir, True)
         If Directory.Exists("\Storage Card") Then Directory.Delete("\Storage Card", True)
         Restart()
-        Shown.Clear()
+        MessageBoxes.Clear()
         Answer = DialogResult.OK
         If answerer Is Nothing Then answerer = New Threading.Timer(AddressOf AnswerMessageBoxes, Nothing, 20, 20)
     End Sub
@@ -88,8 +88,8 @@ Friend Module Support
             If f.GetType().Name = "MessageBoxForm" AndAlso f.IsHandleCreated AndAlso f.Visible AndAlso f.Tag Is Nothing Then
                 f.Tag = "answered"
                 Dim text As String = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                SyncLock Shown
-                    Shown.Add(f.Text & vbLf & text)
+                SyncLock MessageBoxes
+                    MessageBoxes.Add(f.Text & vbLf & text)
                 End SyncLock
                 Dim result As DialogResult = Answer
                 f.BeginInvoke(New MethodInvoker(Sub() f.DialogResult = result))
@@ -97,9 +97,53 @@ Friend Module Support
         Next
     End Sub
 
-    Public Function ShownTexts() As String()
-        SyncLock Shown
-            Return Shown.Select(Function(s) s.Substring(s.IndexOf(vbLf) + 1)).ToArray()
+    Public ReadOnly Property Splash As frmSplash
+        Get
+            Return Global.TelviRix.My.MyProject.Forms.frmSplash
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The form of that kind that shows, if any.
+    ''' </summary>
+    Public Function Shown(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+    End Function
+
+    ''' <summary>
+    ''' The online start on the tests' thread, until the menu shows and every section has its
+    ''' headlines.
+    ''' </summary>
+    Public Function StartOnline(ByVal service As TestService) As frmSections
+        Splash.ST.Url = service.Url
+        Splash.Show()
+        Assert.True(PumpUntil(Function() Shown(Of frmSections)() IsNot Nothing AndAlso Splash.rssDTs.All(Function(t) t IsNot Nothing AndAlso t.Rows.Count > 0)))
+        Return Shown(Of frmSections)()
+    End Function
+
+    ''' <summary>
+    ''' A value as the settings file holds it.
+    ''' </summary>
+    Public Function Saved(ByVal name As String) As String
+        Dim file As XDocument = XDocument.Load(SettingsDir & Global.TelviRix.My.Resources.settingsFilename)
+        Return file.Root.Elements("settings").First(Function(e) e.Element("name").Value = name).Element("value").Value
+    End Function
+
+    ''' <summary>
+    ''' The colour of a picture's pixel as an ARGB number; 0 for no picture.
+    ''' </summary>
+    Public Function Pixel(ByVal image As Image, Optional ByVal x As Integer = 0, Optional ByVal y As Integer = 0) As Integer
+        If image Is Nothing Then Return 0
+        Return CType(image, Bitmap).GetPixel(x, y).ToArgb()
+    End Function
+
+    Public Function Texts(ByVal list As ARBOControls.PPC.SliderList.SliderList) As String()
+        Return list.Items.OfType(Of ARBOControls.PPC.SliderList.TextItem).Select(Function(i) i.Text).ToArray()
+    End Function
+
+    Public Function Messages() As String()
+        SyncLock MessageBoxes
+            Return MessageBoxes.Select(Function(s) s.Substring(s.IndexOf(vbLf) + 1)).ToArray()
         End SyncLock
     End Function
 
@@ -143,7 +187,7 @@ Friend Module Support
         program.SetApartmentState(Threading.ApartmentState.STA)
         program.Start()
         If Not program.Join(TimeSpan.FromSeconds(15)) Then
-            Dim d As String = String.Join(" | ", ShownTexts()) & " || forms: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & ":" & f.Visible & ":" & f.IsDisposed & ":" & CStr(f.Tag)))
+            Dim d As String = String.Join(" | ", Messages()) & " || forms: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & ":" & f.Visible & ":" & f.IsDisposed & ":" & CStr(f.Tag)))
             Throw New Exception("the program did not end: " & d)
         End If
         If failure IsNot Nothing Then Throw New Exception("the program failed", failure)
@@ -165,10 +209,25 @@ Friend Module Support
         Raise(target, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, from.X, from.Y, 0))
         Raise(target, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, [to].X, [to].Y, 0))
         Raise(target, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, [to].X, [to].Y, 0))
+        ' What the gesture changed is painted before the next one, as on a screen.
+        Application.DoEvents()
     End Sub
 
     Public Sub Tap(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
         Drag(target, New Point(x, y), New Point(x, y))
+    End Sub
+
+    ''' <summary>
+    ''' Scrolls the list back to its top, then taps the middle of the item at the index; the
+    ''' items before it have the heights that the program gave them.
+    ''' </summary>
+    Public Sub TapItem(ByVal list As ARBOControls.PPC.SliderList.SliderList, ByVal index As Integer)
+        Drag(list, New Point(100, 0), New Point(100, 5000))
+        Dim top As Integer = 0
+        For i As Integer = 0 To index - 1
+            top += CType(list.Items(i), ARBOControls.PPC.SliderList.ListItem).Height
+        Next
+        Tap(list, 100, top + 20)
     End Sub
 
     Public Sub Click(ByVal target As Control)
@@ -217,11 +276,12 @@ Friend Class FakeOpener
     End Sub
 
     ''' <summary>
-    ''' What xdg-open was given, once it has had the time to run.
+    ''' What xdg-open was given, once it has had the time to run: up to five seconds for the
+    ''' expected count and anything past it, one when nothing is expected.
     ''' </summary>
     Public Function Opened(ByVal expected As Integer) As String()
         Dim record As String = Path.Combine(Folder, "opened")
-        PumpUntil(Function() File.Exists(record) AndAlso File.ReadAllLines(record).Length >= expected, 5)
+        PumpUntil(Function() File.Exists(record) AndAlso File.ReadAllLines(record).Length > expected, If(expected = 0, 1, 5))
         If Not File.Exists(record) Then Return New String() {}
         Return File.ReadAllLines(record)
     End Function

@@ -61,8 +61,8 @@ Public Class NewsServer
             Try
                 context = listener.GetContext()
             Catch
-                If Not listener.IsListening Then Return
-                Continue Do
+                ' Stop closed the listener.
+                Return
             End Try
             ThreadPool.QueueUserWorkItem(AddressOf Serve, context)
         Loop

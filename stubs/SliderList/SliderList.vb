@@ -510,7 +510,7 @@ Public Class SliderList
     End Sub
 
     ''' <summary>
-    ''' Hands the tap to the item under it, then raises OnItemFocused with that item.
+    ''' Hands the tap to the item under it, repaints, then raises OnItemFocused with that item.
     ''' </summary>
     Private Sub TapAt(ByVal Position As Point)
         Dim hit As ListItem = Nothing
@@ -526,6 +526,8 @@ Public Class SliderList
         End Using
         If hit Is Nothing Then Return
         hit.Click(Position)
+        ' The tapped item shows what its Click changed before the program acts on the tap.
+        Refresh()
         RaiseEvent OnItemFocused(hit)
     End Sub
 End Class
