@@ -230,6 +230,7 @@ Public Class frmSections
                 ' The tag 3 handler indexes position 3 on that basis.
                 createCheckboxItem(My.Resources.config_syncimage, "Cache to Storage Card (slower)", settingsFile.storage, SliderList2, 3)
             End If
+            createCheckboxItem(My.Resources.config_clearcache, "Clear Cache", False, SliderList2, 4)
 
             createTextItem("Last RSS Sync:", True, SliderList2)
             createTextItem(settingsFile.parseDATETIME(settingsFile.lastSync), False, SliderList2)
@@ -439,7 +440,7 @@ Public Class frmSections
 
 
         ElseIf (item.Tag = 4) Then
-            If ((Checked) And (MessageBox.Show("Are you sure?", "Clear Cache", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes)) Then
+            If ((Checked) AndAlso (MessageBox.Show("Are you sure?", "Clear Cache", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes)) Then
                 Windows.Forms.Cursor.Current = Cursors.WaitCursor
                 Cursor.Show()
                 settingsFile.clearCache()
@@ -447,7 +448,7 @@ Public Class frmSections
                 Windows.Forms.Cursor.Current = Cursors.Default
 
                 SliderList2.BeginUpdate()
-                Dim tmpHead As HeadlineCheckItem = CType(SliderList2.Items.Item(4), HeadlineCheckItem)
+                Dim tmpHead As HeadlineCheckItem = item
                 tmpHead.Checked = False
                 SliderList2.EndUpdate()
                 MessageBox.Show("Cache cleared!")
@@ -457,7 +458,7 @@ Public Class frmSections
                 End If
             Else
                 SliderList2.BeginUpdate()
-                Dim tmpHead As HeadlineCheckItem = CType(SliderList2.Items.Item(4), HeadlineCheckItem)
+                Dim tmpHead As HeadlineCheckItem = item
                 tmpHead.Checked = False
                 SliderList2.EndUpdate()
             End If

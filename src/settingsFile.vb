@@ -350,12 +350,11 @@ Module settingsFile
 
     Public Sub clearCache()
         Dim ffs As String() = Directory.GetFiles(cachePath & "c\", "*")
-        Dim cacheDir As String = cachePath & "c\"
         For Each f As String In ffs
             Try
                 ' Entries named exactly "s" or "h" are kept. A file that cannot be deleted is
                 ' skipped.
-                If Not (f = cacheDir & "s" Or f = cacheDir & "h") Then
+                If Not (Path.GetFileName(f) = "s" Or Path.GetFileName(f) = "h") Then
                     File.Delete(f)
                 End If
             Catch ex As Exception
