@@ -348,6 +348,8 @@ Public Class SliderList
     Private updating As Integer = 0
     Private scroll As Integer = 0
 
+    Private ReadOnly measuring As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+
     Private pressed As Boolean = False
     Private dragging As Boolean = False
     Private downPoint As Point
@@ -398,31 +400,25 @@ Public Class SliderList
 
     ''' <summary>
     ''' The tops of the items in the list's coordinates, and their heights, as now scrolled.
+    ''' Items are measured on a bitmap's Graphics, which needs no window handle: the designer
+    ''' sets TopIndex before the list has a parent.
     ''' </summary>
-    Private Function Layout(ByVal G As Graphics, ByRef heights As Integer()) As Integer()
+    Private Function Layout(ByRef heights As Integer()) As Integer()
         Dim tops(_items.Count - 1) As Integer
         ReDim heights(_items.Count - 1)
         Dim y As Integer = -scroll
         For i As Integer = 0 To _items.Count - 1
             tops(i) = y
-            heights(i) = CType(_items(i), ListItem).Measure(G, ClientSize.Width)
+            heights(i) = CType(_items(i), ListItem).Measure(measuring, ClientSize.Width)
             y += heights(i)
         Next
         Return tops
     End Function
 
-    Private Function ContentHeight(ByVal G As Graphics) As Integer
+    Private Function MaxScroll() As Integer
         Dim heights As Integer() = Nothing
-        Layout(G, heights)
-        Dim total As Integer = 0
-        For Each h As Integer In heights
-            total += h
-        Next
-        Return total
-    End Function
-
-    Private Function MaxScroll(ByVal G As Graphics) As Integer
-        Return Math.Max(0, ContentHeight(G) - ClientSize.Height)
+        Layout(heights)
+        Return Math.Max(0, heights.Sum() - ClientSize.Height)
     End Function
 
     ''' <summary>
@@ -430,23 +426,19 @@ Public Class SliderList
     ''' </summary>
     Public Property TopIndex As Integer
         Get
-            Using G As Graphics = CreateGraphics()
-                Dim heights As Integer() = Nothing
-                Dim tops As Integer() = Layout(G, heights)
-                For i As Integer = 0 To tops.Length - 1
-                    If tops(i) + heights(i) > 0 Then Return i
-                Next
-            End Using
+            Dim heights As Integer() = Nothing
+            Dim tops As Integer() = Layout(heights)
+            For i As Integer = 0 To tops.Length - 1
+                If tops(i) + heights(i) > 0 Then Return i
+            Next
             Return 0
         End Get
         Set(ByVal value As Integer)
-            Using G As Graphics = CreateGraphics()
-                Dim heights As Integer() = Nothing
-                Dim tops As Integer() = Layout(G, heights)
-                If value >= 0 And value < tops.Length Then
-                    scroll = Math.Min(MaxScroll(G), Math.Max(0, scroll + tops(value)))
-                End If
-            End Using
+            Dim heights As Integer() = Nothing
+            Dim tops As Integer() = Layout(heights)
+            If value >= 0 And value < tops.Length Then
+                scroll = Math.Min(MaxScroll(), Math.Max(0, scroll + tops(value)))
+            End If
             Repaint()
         End Set
     End Property
@@ -455,10 +447,9 @@ Public Class SliderList
         Dim G As Graphics = e.Graphics
         G.Clear(BackColor)
         Dim heights As Integer() = Nothing
-        Dim tops As Integer() = Layout(G, heights)
-        Dim total As Integer = 0
+        Dim tops As Integer() = Layout(heights)
+        Dim total As Integer = heights.Sum()
         For i As Integer = 0 To _items.Count - 1
-            total += heights(i)
             If tops(i) + heights(i) > 0 And tops(i) < ClientSize.Height Then
                 CType(_items(i), ListItem).Paint(G, tops(i), ClientSize.Width)
             End If
@@ -492,9 +483,7 @@ Public Class SliderList
         If pressed Then
             If Math.Abs(e.Y - downPoint.Y) > TapSlop Then dragging = True
             If dragging Then
-                Using G As Graphics = CreateGraphics()
-                    scroll = Math.Min(MaxScroll(G), Math.Max(0, downScroll - (e.Y - downPoint.Y)))
-                End Using
+                scroll = Math.Min(MaxScroll(), Math.Max(0, downScroll - (e.Y - downPoint.Y)))
                 Invalidate()
             End If
         End If
@@ -514,16 +503,14 @@ Public Class SliderList
     ''' </summary>
     Private Sub TapAt(ByVal Position As Point)
         Dim hit As ListItem = Nothing
-        Using G As Graphics = CreateGraphics()
-            Dim heights As Integer() = Nothing
-            Dim tops As Integer() = Layout(G, heights)
-            For i As Integer = 0 To tops.Length - 1
-                If Position.Y >= tops(i) And Position.Y < tops(i) + heights(i) Then
-                    hit = CType(_items(i), ListItem)
-                    Exit For
-                End If
-            Next
-        End Using
+        Dim heights As Integer() = Nothing
+        Dim tops As Integer() = Layout(heights)
+        For i As Integer = 0 To tops.Length - 1
+            If Position.Y >= tops(i) And Position.Y < tops(i) + heights(i) Then
+                hit = CType(_items(i), ListItem)
+                Exit For
+            End If
+        Next
         If hit Is Nothing Then Return
         hit.Click(Position)
         ' The tapped item shows what its Click changed before the program acts on the tap.
