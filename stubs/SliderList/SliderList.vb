@@ -162,18 +162,14 @@ Public Class TextItem
 End Class
 
 ''' <summary>
-''' A headline: Thumbnail on the left, Text with HeadlineText under it, and on the right the
-''' checked or unchecked icon. A tap on an item that has icons flips Checked.
+''' A text item with a checked and an unchecked icon. Every change of Checked raises
+''' OnItemChecked.
 ''' </summary>
-Public Class HeadlineCheckItem
+Public MustInherit Class CheckableItem
     Inherits TextItem
 
     Private _checked As Boolean
 
-    Public Property Thumbnail As Bitmap
-    Public Property HeadlineText As String = ""
-    Public Property HeadlineFont As Font
-    Public Property HeadlineColor As Color = Color.Gray
     Public Property IconChecked As Image
     Public Property IconUnchecked As Image
 
@@ -183,9 +179,6 @@ Public Class HeadlineCheckItem
         MyBase.New(list)
     End Sub
 
-    ''' <summary>
-    ''' Every change raises OnItemChecked.
-    ''' </summary>
     Public Property Checked As Boolean
         Get
             Return _checked
@@ -195,15 +188,39 @@ Public Class HeadlineCheckItem
             _checked = value
             ParentList.Repaint()
             RaiseEvent OnItemChecked(Me, value)
+            CheckedChanged()
         End Set
     End Property
 
-    Private ReadOnly Property Icon As Image
+    ''' <summary>
+    ''' Runs after OnItemChecked was raised for a change.
+    ''' </summary>
+    Protected Overridable Sub CheckedChanged()
+    End Sub
+
+    Protected ReadOnly Property Icon As Image
         Get
             If Checked Then Return IconChecked
             Return IconUnchecked
         End Get
     End Property
+End Class
+
+''' <summary>
+''' A headline: Thumbnail on the left, Text with HeadlineText under it, and on the right the
+''' checked or unchecked icon. A tap on an item that has icons flips Checked.
+''' </summary>
+Public Class HeadlineCheckItem
+    Inherits CheckableItem
+
+    Public Property Thumbnail As Bitmap
+    Public Property HeadlineText As String = ""
+    Public Property HeadlineFont As Font
+    Public Property HeadlineColor As Color = Color.Gray
+
+    Public Sub New(ByVal list As SliderList)
+        MyBase.New(list)
+    End Sub
 
     Protected Overrides ReadOnly Property LeftSpace As Integer
         Get
@@ -258,39 +275,17 @@ End Class
 ''' group.
 ''' </summary>
 Public Class RadioItem
-    Inherits TextItem
+    Inherits CheckableItem
 
-    Private _checked As Boolean
     Friend Group As RadioGroupItem
-
-    Public Property IconChecked As Image
-    Public Property IconUnchecked As Image
-
-    Public Event OnItemChecked(ByVal Item As IItem, ByVal Checked As Boolean)
 
     Public Sub New(ByVal list As SliderList)
         MyBase.New(list)
     End Sub
 
-    Public Property Checked As Boolean
-        Get
-            Return _checked
-        End Get
-        Set(ByVal value As Boolean)
-            If value = _checked Then Return
-            _checked = value
-            ParentList.Repaint()
-            RaiseEvent OnItemChecked(Me, value)
-            If value And Group IsNot Nothing Then Group.CheckedChanged(Me)
-        End Set
-    End Property
-
-    Private ReadOnly Property Icon As Image
-        Get
-            If Checked Then Return IconChecked
-            Return IconUnchecked
-        End Get
-    End Property
+    Protected Overrides Sub CheckedChanged()
+        If Checked And Group IsNot Nothing Then Group.UncheckOthers(Me)
+    End Sub
 
     Protected Overrides ReadOnly Property LeftSpace As Integer
         Get
@@ -331,7 +326,7 @@ Public Class RadioGroupItem
         ParentList.Repaint()
     End Sub
 
-    Friend Sub CheckedChanged(ByVal radio As RadioItem)
+    Friend Sub UncheckOthers(ByVal radio As RadioItem)
         For Each other As RadioItem In radios
             If other IsNot radio Then other.Checked = False
         Next
