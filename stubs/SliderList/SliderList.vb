@@ -13,7 +13,6 @@ Public MustInherit Class ListItem
     Implements IItem
 
     Protected ReadOnly ParentList As SliderList
-    Protected _height As Integer
 
     Public Sub New(ByVal list As SliderList)
         Me.ParentList = list
@@ -21,14 +20,7 @@ Public MustInherit Class ListItem
 
     Public Property Tag As Object Implements IItem.Tag
 
-    Public Overridable Property Height As Integer
-        Get
-            Return _height
-        End Get
-        Set(ByVal value As Integer)
-            _height = value
-        End Set
-    End Property
+    Public Property Height As Integer
 
     ''' <summary>
     ''' The height the item takes at the given width; text items measure their text here.
@@ -143,8 +135,8 @@ Public Class TextItem
     ''' An AutoStretch item, or one whose height was never set, grows to fit its wrapped text.
     ''' </summary>
     Friend Overrides Function Measure(ByVal G As Graphics, ByVal Width As Integer) As Integer
-        If AutoStretch Or _height = 0 Then Return Math.Max(_height, ContentHeight(G, Width))
-        Return _height
+        If AutoStretch Or Height = 0 Then Return Math.Max(Height, ContentHeight(G, Width))
+        Return Height
     End Function
 
     Public Overrides Sub Paint(ByVal G As Graphics, ByVal Top As Integer, ByVal Width As Integer)
