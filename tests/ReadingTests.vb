@@ -73,7 +73,7 @@ Public Class ReadingTests
             settingsFile.loadReadArticles()
             settingsFile.readArticle(TestService.Link(2, 3))
             settingsFile.saveReadArticles()
-            Using cached As New Bitmap(120, 90), file As New FileStream(DefaultCache & "c\s202.jpg", FileMode.Create)
+            Using cached As New Bitmap(120, 90), file As New FileStream(Cache & "s202.jpg", FileMode.Create)
                 Graphics.FromImage(cached).Clear(Color.Red)
                 cached.Save(file, Imaging.ImageFormat.Jpeg)
             End Using
@@ -134,7 +134,7 @@ Public Class ReadingTests
             ' The picture: downloaded, cached, in the small frame and as the headline's thumbnail.
             Assert.True(PumpUntil(Function() story.pbSmall.Visible))
             Assert.True(story.pbEnlarge.Visible)
-            Assert.True(File.Exists(DefaultCache & "c\s002.jpg"))
+            Assert.True(File.Exists(Cache & "s002.jpg"))
             Assert.InRange(CInt(Color.FromArgb(Pixel(Headline(news, 1).Thumbnail, 40, 40)).B), 130, 190)
 
             ' The picture view with its caption, and back by a tap on the picture or by Back.

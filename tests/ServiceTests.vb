@@ -107,13 +107,12 @@ Public Class ServiceTests
         Using service As New TestService()
             Dim icons As List(Of Integer) = SyncedRun(service)
 
-            Dim cache As String = settingsFile.cachePath & "c\"
             For section As Integer = 0 To 8
-                Assert.True(File.Exists(cache & "h" & section))
+                Assert.True(File.Exists(Cache & "h" & section))
                 For n As Integer = 1 To If(section = 0, 12, If(section = 2, 25, 2))
                     Dim id As String = TestService.StoryId(section, n)
-                    Assert.True(File.Exists(cache & "s" & id), id)
-                    Assert.True((n Mod 2 = 0) = File.Exists(cache & "s" & id & ".jpg"), id & ".jpg")
+                    Assert.True(File.Exists(Cache & "s" & id), id)
+                    Assert.True((n Mod 2 = 0) = File.Exists(Cache & "s" & id & ".jpg"), id & ".jpg")
                 Next
             Next
             Dim frames As Integer() = {Global.TelviRix.My.Resources.conn_sync1, Global.TelviRix.My.Resources.conn_sync2}.Select(Function(i) Pixel(i)).ToArray()

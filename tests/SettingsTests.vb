@@ -7,8 +7,6 @@ Imports ARBOControls.PPC.SliderList
 Public Class SettingsTests
     Inherits ProgramTest
 
-    Private Shared ReadOnly Cache As String = DefaultCache & "c\"
-
     Private Shared Function OpenSettings(ByVal menu As frmSections) As SliderList
         Click(menu.pbSettings)
         Assert.True(menu.SliderList2.Visible)

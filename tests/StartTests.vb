@@ -88,20 +88,19 @@ Public Class StartTests
     <Fact>
     Public Sub TheMenuLaysOutNineTilesWithThePressedOneDown()
         Dim menu As Bitmap = CType(ZenreLioItem.reconstructMenu(3), Bitmap)
-        Dim normal As Color = Global.TelviRix.My.Resources.sect_world.GetPixel(0, 0)
-        Dim pressed As Color = Global.TelviRix.My.Resources.sect_seasia_down.GetPixel(0, 0)
+        Dim normal As Integer = Pixel(Global.TelviRix.My.Resources.sect_world)
+        Dim pressed As Integer = Pixel(Global.TelviRix.My.Resources.sect_seasia_down)
         Dim corners As Point() = {New Point(10, 10), New Point(180, 10), New Point(10, 180), New Point(10, 350), New Point(180, 350), New Point(10, 520), New Point(180, 520), New Point(10, 690), New Point(180, 690)}
 
         Assert.Equal(New Size(350, 860), menu.Size)
         For ct As Integer = 0 To 8
             Assert.Equal(corners(ct), New Point(ZenreLioItem.itemXYArr(ct, 0), ZenreLioItem.itemXYArr(ct, 1)))
-            Dim expected As Color = If(ct = 3, pressed, normal)
-            Assert.Equal(expected.ToArgb(), menu.GetPixel(corners(ct).X + 1, corners(ct).Y + 1).ToArgb())
+            Assert.Equal(If(ct = 3, pressed, normal), Pixel(menu, corners(ct).X + 1, corners(ct).Y + 1))
         Next
         ' The wide singapore tile fills its row; the gaps show the menu's background.
-        Assert.Equal(normal.ToArgb(), menu.GetPixel(320, 300).ToArgb())
-        Assert.Equal(Color.FromArgb(29, 29, 29).ToArgb(), menu.GetPixel(175, 100).ToArgb())
-        Assert.Equal(normal.ToArgb(), CType(ZenreLioItem.reconstructMenu(-1), Bitmap).GetPixel(11, 351).ToArgb())
+        Assert.Equal(normal, Pixel(menu, 320, 300))
+        Assert.Equal(Color.FromArgb(29, 29, 29).ToArgb(), Pixel(menu, 175, 100))
+        Assert.Equal(normal, Pixel(ZenreLioItem.reconstructMenu(-1), 11, 351))
     End Sub
 
 End Class

@@ -11,7 +11,10 @@ Imports System.Reflection
 Friend Module Support
 
     Public ReadOnly SettingsDir As String = Global.TelviRix.My.Resources.settingsPath
-    Public ReadOnly DefaultCache As String = SettingsDir
+    ''' <summary>
+    ''' The cache's folder while the cache is not on the storage card.
+    ''' </summary>
+    Public ReadOnly Cache As String = SettingsDir & "c\"
 
     ''' <summary>
     ''' Each message box shown: its caption, a newline, then its text.
@@ -66,7 +69,7 @@ Friend Module Support
         settingsFile.lastSync = Now.AddDays(-7)
         settingsFile.syncStart = Now.AddHours(-7)
         settingsFile.syncEnd = Now.AddHours(-7)
-        settingsFile.cachePath = DefaultCache
+        settingsFile.cachePath = SettingsDir
         settingsFile.offline = False
         settingsFile.ready4Syn = -9
         settingsFile.perPage = 10
