@@ -340,9 +340,9 @@ Module settingsFile
         saveReadArticles()
         Dim ffs As String() = Directory.GetFiles(cachePath & "c\", "s*")
         For Each f As String In ffs
-            ' Only files starting with "s" are aged. Age is counted in whole days and compared
-            ' with minCacheHour.
-            If Not Now.Subtract(File.GetCreationTime(f)).Days <= CInt(My.Resources.minCacheHour) Then
+            ' Only stories and their pictures, whose names start with "s", are aged; the story
+            ' schema "s" is kept. Age is counted in whole days and compared with minCacheHour.
+            If Path.GetFileName(f) <> "s" AndAlso Not Now.Subtract(File.GetCreationTime(f)).Days <= CInt(My.Resources.minCacheHour) Then
                 File.Delete(f)
             End If
         Next

@@ -21,7 +21,7 @@ Public Class ReadingTests
         Tap(list, ZenreLioItem.itemXYArr(section, 0) + 90, ZenreLioItem.itemXYArr(section, 1) + 80 - scroll)
     End Sub
 
-    Private Shared Function OpenSection(ByVal service As TestService, ByVal section As Integer) As frmSectionNews
+    Friend Shared Function OpenSection(ByVal service As TestService, ByVal section As Integer) As frmSectionNews
         TapTile(StartOnline(service), section)
         Return Shown(Of frmSectionNews)()
     End Function

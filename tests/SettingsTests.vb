@@ -188,13 +188,18 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub ExitSavesTheSettingsAndReadListRemovesOldStoriesAndEnds()
+    Public Sub ExitSavesTheSettingsAndReadListRemovesOldStoriesButNotTheSchemaAndEnds()
         Using service As New TestService()
-            Dim menu As frmSections = StartOnline(service)
+            ' A story read online writes the story schema "s" and the story "s001" to the cache.
+            Dim news As frmSectionNews = ReadingTests.OpenSection(service, 0)
+            TapItem(news.sliderList1, 0)
+            Click(Shown(Of frmNewsItem)().pbBack)
+            Click(news.pbBack)
+            Dim menu As frmSections = Shown(Of frmSections)()
             For Each f As String In {"s101", "s102", "s103.jpg", "h0"}
                 File.WriteAllText(Cache & f, f)
             Next
-            For Each f As String In {"s101", "s103.jpg", "h0"}
+            For Each f As String In {"s", "s101", "s103.jpg", "h0"}
                 File.SetLastWriteTime(Cache & f, Now.AddDays(-(CInt(Global.TelviRix.My.Resources.minCacheHour) + 1)))
             Next
             File.SetLastWriteTime(Cache & "s102", Now.AddDays(-CInt(Global.TelviRix.My.Resources.minCacheHour)))
@@ -204,10 +209,17 @@ Public Class SettingsTests
             Click(menu.pbExit)
 
             Assert.Equal(0, Application.OpenForms.Count)
-            Assert.Equal({"s102", "h0"}, {"s101", "s102", "s103.jpg", "h0"}.Where(Function(f) File.Exists(Cache & f)))
+            Assert.Equal({"s", "s001", "s102", "h0"}, {"s", "s001", "s101", "s102", "s103.jpg", "h0"}.Where(Function(f) File.Exists(Cache & f)))
             Assert.Equal("11", Saved("fontSize"))
             settingsFile.loadReadArticles()
             Assert.True(settingsFile.isReadArticle(TestService.Link(4, 1)))
+
+            ' After the next start, the story still cached opens from the cache.
+            Restart()
+            news = ReadingTests.OpenSection(service, 0)
+            service.Stop()
+            TapItem(news.sliderList1, 0)
+            Assert.Equal("Title 001", Shown(Of frmNewsItem)().lblTitle.Text)
         End Using
     End Sub
 
