@@ -16,15 +16,15 @@ Public Class Engine
         Dim sysInfo As New Tapi()
         sysInfo.Initialize()
 
-        Dim line As Line = _
-        sysInfo.CreateLine(0, _
-        LINEMEDIAMODE.INTERACTIVEVOICE, LINECALLPRIVILEGE.MONITOR)
+        Dim line As Line = Nothing
         Try
+            line = sysInfo.CreateLine(0, _
+            LINEMEDIAMODE.INTERACTIVEVOICE, LINECALLPRIVILEGE.MONITOR)
             Return getGeneralInfo(line)
         Catch ex As Exception
             Throw New Exception("could not get device id")
         Finally
-            line.Dispose()
+            If line IsNot Nothing Then line.Dispose()
             sysInfo.Shutdown()
         End Try
 

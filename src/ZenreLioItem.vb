@@ -147,7 +147,9 @@ Public Class ZenreLioItem
         Dim menuGraphics As Graphics
         menuGraphics = Graphics.FromImage(bmpMenu)
 
-        menuGraphics.FillRectangle(New SolidBrush(Color.FromArgb(29, 29, 29)), New Rectangle(0, 0, bmpMenu.Width, bmpMenu.Height))
+        Using background As New SolidBrush(Color.FromArgb(29, 29, 29))
+            menuGraphics.FillRectangle(background, New Rectangle(0, 0, bmpMenu.Width, bmpMenu.Height))
+        End Using
 
         Dim h, v As Integer
         Dim ct As Integer
@@ -213,8 +215,9 @@ Public Class ZenreLioItemQVGA
 
         MyBase.Click(Position)
 
-        ' A tap that hits no tile leaves section at -1.
+        ' A tap that hits no tile leaves section and clickedItem at -1.
         section = -1
+        clickedItem = -1
 
 
         If ThumbRect.Contains(Position) Then

@@ -77,13 +77,13 @@ Public Class frmNewsItem
         ' with ".jpg".
         Dim CacheFile As String = CachePath & storyURL.Substring(storyURL.LastIndexOf("/") + 1).Replace(".html", "").Replace("STIStory_", "")
 
-        ' In offline mode the cache is always used. If the file is missing, ReadXml fails and the
-        ' user gets the "not synced" message.
+        ' In offline mode the cache is always used. If the schema or the file is missing, the read
+        ' fails and the user gets the "not synced" message.
         If (IO.File.Exists(CacheFile) And settingsFile.haveSchema) Or settingsFile.offline Then
             ds = New DataSet
-            ds.ReadXmlSchema(CachePath)
 
             Try
+                ds.ReadXmlSchema(CachePath)
                 ds.ReadXml(CacheFile)
             Catch ex As Exception
                 ds = Nothing
@@ -213,7 +213,7 @@ Public Class frmNewsItem
             If Not String.IsNullOrEmpty(imgURL) Then
                 Dim loadThread As New Threading.Thread(AddressOf GetImageFromURL)
                 loadThread.Name = "loadImage" & imgURL
-                loadThread.Start()
+                loadThread.Start(New String() {storyURL, imgURL})
             Else
                 removeImage()
             End If
@@ -221,34 +221,49 @@ Public Class frmNewsItem
     End Sub
 
     ''' <summary>
-    ''' Runs on a worker thread and touches no controls. It reports only through imgImg and imgRes,
-    ''' which tmrImg polls every 500 ms. A cached picture is used before any download.
+    ''' Runs on a worker thread and touches no controls. It is given its story's link and picture
+    ''' address, and reports only through imgImg and imgRes, which tmrImg polls every 500 ms, while
+    ''' that story still shows. A cached picture is used before any download.
     ''' </summary>
-    Private Sub GetImageFromURL()
-        Dim CacheFile As String = settingsFile.cachePath & "c\s" & storyURL.Substring(storyURL.LastIndexOf("/") + 1).Replace(".html", ".jpg").Replace("STIStory_", "")
+    Private Sub GetImageFromURL(ByVal urls As Object)
+        Dim forStory As String = urls(0)
+        Dim img As Image = Nothing
+        Dim res As Int32 = 1
+        Dim CacheFile As String = settingsFile.cachePath & "c\s" & forStory.Substring(forStory.LastIndexOf("/") + 1).Replace(".html", ".jpg").Replace("STIStory_", "")
         If System.IO.File.Exists(CacheFile) Then
-            imgImg = New Bitmap(System.IO.File.OpenRead(CacheFile))
-            imgRes = 0
+            Try
+                ' The picture is copied, so the file is closed at once.
+                Using fs As IO.FileStream = System.IO.File.OpenRead(CacheFile), cached As New Bitmap(fs)
+                    img = New Bitmap(cached)
+                End Using
+                res = 0
+            Catch ex As Exception
+                res = 1
+            End Try
         Else
             Try
-                Dim req As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(imgURL), System.Net.HttpWebRequest)
+                Dim req As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(urls(1)), System.Net.HttpWebRequest)
 
-                Dim response As System.Net.HttpWebResponse = DirectCast(req.GetResponse(), System.Net.HttpWebResponse)
-                imgImg = New Bitmap(response.GetResponseStream())
-
-                ' The bitmap is built before the response is closed, because it reads from the
-                ' response stream.
-                response.Close()
+                ' The bitmap reads from the response stream, so it is copied before the response is
+                ' closed; the response is closed also when the data is no picture.
+                Using response As System.Net.HttpWebResponse = DirectCast(req.GetResponse(), System.Net.HttpWebResponse), received As New Bitmap(response.GetResponseStream())
+                    img = New Bitmap(received)
+                End Using
                 ' Saved as JPEG whatever the source format, under the name the cache check above
                 ' looks for.
                 Using fs As New IO.FileStream(CacheFile, IO.FileMode.Create)
-                    imgImg.Save(fs, Imaging.ImageFormat.Jpeg)
+                    img.Save(fs, Imaging.ImageFormat.Jpeg)
                 End Using
 
-                imgRes = 0
+                res = 0
             Catch ex As Exception
-                imgRes = 1
+                res = 1
             End Try
+        End If
+        ' A story that no longer shows drops its picture.
+        If forStory = storyURL Then
+            imgImg = img
+            imgRes = res
         End If
     End Sub
 

@@ -189,9 +189,11 @@ Public Class frmSectionNews
 
     Private Function getSectionImage(ByRef fn As String) As Object
         If System.IO.File.Exists(fn) Then
-            Dim newImage As System.Drawing.Image = New System.Drawing.Bitmap(System.IO.File.OpenRead(fn))
-            Dim sz As New System.Drawing.Size(90, 90)
-            Return imgResize(newImage, sz)
+            Using fs As System.IO.FileStream = System.IO.File.OpenRead(fn)
+                Dim newImage As System.Drawing.Image = New System.Drawing.Bitmap(fs)
+                Dim sz As New System.Drawing.Size(90, 90)
+                Return imgResize(newImage, sz)
+            End Using
         Else
             Dim newImage As System.Drawing.Image = My.Resources.nothumb
             Dim sz As New System.Drawing.Size(90, 90)

@@ -117,19 +117,18 @@ Public Class frmSplash
         req.Method = "GET"
         Dim rep As HttpWebResponse = req.GetResponse()
 
-        Dim inStream As Stream = rep.GetResponseStream
-        Dim outStream As New FileStream(My.Resources.filename, FileMode.Create)
+        ' Both streams are closed also when the download fails partway.
+        Using inStream As Stream = rep.GetResponseStream, outStream As New FileStream(My.Resources.filename, FileMode.Create)
 
-        ReDim buffer(4095)
-        size = inStream.Read(buffer, 0, buffer.Length)
-
-        While (size > 0)
-            outStream.Write(buffer, 0, size)
+            ReDim buffer(4095)
             size = inStream.Read(buffer, 0, buffer.Length)
-        End While
 
-        inStream.Close()
-        outStream.Close()
+            While (size > 0)
+                outStream.Write(buffer, 0, size)
+                size = inStream.Read(buffer, 0, buffer.Length)
+            End While
+
+        End Using
     End Sub
 
 
@@ -159,7 +158,6 @@ Public Class frmSplash
 
 
         If settingsFile.syncAll Then
-            settingsFile.lastSync = Now()
             settingsFile.saveSettings()
         End If
     End Sub
@@ -196,13 +194,19 @@ Public Class frmSplash
 
             If settingsFile.syncAll Then
                 rssDTs(i).WriteXml(cPath & i)
-                If Not schemaOnce Then
-                    schemaOnce = True
-                    rssDTs(i).WriteXmlSchema(cPath)
-                End If
+                SyncLock rssDTs
+                    If Not schemaOnce Then
+                        schemaOnce = True
+                        rssDTs(i).WriteXmlSchema(cPath)
+                    End If
+                End SyncLock
             End If
 
-            settingsFile.ready4Syn += 1
+            ' The last of the nine sections to come in brings ready4Syn to 0; with offline sync
+            ' on, all their headlines are cached then.
+            If Threading.Interlocked.Increment(settingsFile.ready4Syn) = 0 And settingsFile.syncAll Then
+                settingsFile.lastSync = Now()
+            End If
         End If
     End Sub
 
@@ -293,12 +297,12 @@ Public Class frmSplash
                 If Not File.Exists(path) Then
                     Try
                         Dim req As HttpWebRequest = HttpWebRequest.Create(images(1))
-                        Dim rep As HttpWebResponse = req.GetResponse
-                        Dim bm As New Bitmap(rep.GetResponseStream())
-                        rep.Close()
-
-                        Using fs As New FileStream(path, FileMode.Create)
-                            bm.Save(fs, Imaging.ImageFormat.Jpeg)
+                        ' The bitmap reads from the response stream, so it is saved before both
+                        ' are released.
+                        Using rep As HttpWebResponse = req.GetResponse, bm As New Bitmap(rep.GetResponseStream())
+                            Using fs As New FileStream(path, FileMode.Create)
+                                bm.Save(fs, Imaging.ImageFormat.Jpeg)
+                            End Using
                         End Using
 
                     Catch ex As Exception
@@ -327,7 +331,7 @@ Public Class frmSplash
     Private Sub displaySections()
         If Not canShow Then
             If Not settingsFile.offline Then
-                If Not ST.isMinVersion(My.Resources.version) Then
+                If Not ST.isMinVersion(Val(My.Resources.version)) Then
                     runUpdateProtocol()
                 Else
                     canShow = True

@@ -253,9 +253,9 @@ Module settingsFile
     End Sub
 
     Public Function parseDATETIME(ByVal dt As DateTime) As String
-        ' In a .NET custom format, "/" and ":" become the current culture's date and time
-        ' separators, so reverseparseDATETIME depends on them staying one character wide.
-        Return dt.ToString("dd/MM/yy HH:mm:ss")
+        ' The invariant culture keeps "/" and ":" as they are written, whatever the current
+        ' culture's separators, so reverseparseDATETIME's fixed offsets hold.
+        Return dt.ToString("dd/MM/yy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Public Function reverseparseDATETIME(ByVal dt As String) As DateTime

@@ -13,7 +13,7 @@ Public Class ReadingTests
     ''' <summary>
     ''' Scrolls the menu as a finger does until the tile shows, then taps its middle.
     ''' </summary>
-    Private Shared Sub TapTile(ByVal menu As frmSections, ByVal section As Integer)
+    Friend Shared Sub TapTile(ByVal menu As frmSections, ByVal section As Integer)
         Dim list As SliderList = menu.sliderList1
         Drag(list, New Point(100, 0), New Point(100, 5000))
         Dim scroll As Integer = Math.Max(0, ZenreLioItem.itemXYArr(section, 1) + 160 - list.ClientSize.Height)
@@ -160,6 +160,42 @@ Public Class ReadingTests
             Assert.Equal("Title 002", story.lblTitle.Text)
             Assert.Empty(Messages())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub APictureThatComesAfterItsStoryWasLeftStaysWithThatStory()
+        Dim slow As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        slow.Start()
+        Using service As New TestService()
+            ' Story 002's picture comes from an address that answers only when the test lets it.
+            Dim storyFile As String = Path.Combine(service.Folder, "stories", "STIStory_002.xml")
+            Dim story002 As XDocument = XDocument.Load(storyFile)
+            story002.Root.Element("Table").Element("storyImg").Value = "http://127.0.0.1:" & CType(slow.LocalEndpoint, Net.IPEndPoint).Port & "/pic002.jpg"
+            story002.Save(storyFile)
+            Dim news As frmSectionNews = OpenSection(service, 0)
+            TapItem(news.sliderList1, 1)
+            Dim story As frmNewsItem = Shown(Of frmNewsItem)()
+            Click(story.pbNext)
+            Assert.Equal("Title 003", story.lblTitle.Text)
+
+            Assert.True(PumpUntil(Function() slow.Pending(), 10))
+            Using client As Net.Sockets.TcpClient = slow.AcceptTcpClient(), stream As Net.Sockets.NetworkStream = client.GetStream()
+                Dim request As New StreamReader(stream)
+                Do Until String.IsNullOrEmpty(request.ReadLine())
+                Loop
+                Dim picture As Byte() = File.ReadAllBytes(Path.Combine(service.Folder, "files", "pic002.jpg"))
+                Dim header As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Type: image/jpeg" & vbCrLf & "Content-Length: " & picture.Length & vbCrLf & vbCrLf)
+                stream.Write(header, 0, header.Length)
+                stream.Write(picture, 0, picture.Length)
+            End Using
+
+            ' The picture is cached as story 002's; story 003 has none and shows none.
+            Assert.True(PumpUntil(Function() File.Exists(Cache & "s002.jpg"), 10))
+            Pump(1500)
+            Assert.False(story.pbSmall.Visible)
+            Assert.False(File.Exists(Cache & "s003.jpg"))
+        End Using
+        slow.Stop()
     End Sub
 
     <Fact>

@@ -142,6 +142,17 @@ Public Class ServiceTests
             Assert.True(settingsFile.offline)
             Assert.Equal(TestService.Link(2, 25), CStr(Splash.rssDTs(2).Rows(24)(1)))
             Assert.True(PumpUntil(Function() Pixel(Shown(Of frmSections)().pbSync.Image) = Pixel(Global.TelviRix.My.Resources.conn_offline)))
+
+            ' With the stories and their schema gone from the cache, a story is reported as not
+            ' synced and the list comes back.
+            For Each f As String In Directory.GetFiles(Cache, "s*")
+                File.Delete(f)
+            Next
+            ReadingTests.TapTile(Shown(Of frmSections)(), 0)
+            Dim news As frmSectionNews = Shown(Of frmSectionNews)()
+            TapItem(news.sliderList1, 0)
+            Assert.Equal("This article was not synced and cannot be displayed at the moment.", Messages().Last())
+            Assert.True(news.Visible)
         End Using
     End Sub
 

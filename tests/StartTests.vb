@@ -53,6 +53,26 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub UnderACultureWithOtherSeparatorsTheProgramStartsAndItsDatesComeBack()
+        ' Hungarian writes 1,0 for 1.0 and puts ". " between the parts of a date.
+        Dim ownCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("hu-HU")
+        Try
+            Using service As New TestService()
+                StartOnline(service)
+            End Using
+            settingsFile.lastSync = New DateTime(2026, 12, 1, 8, 30, 15)
+            settingsFile.saveSettings()
+            Restart()
+            settingsFile.loadSettings()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = ownCulture
+        End Try
+
+        Assert.Equal(New DateTime(2026, 12, 1, 8, 30, 15), settingsFile.lastSync)
+    End Sub
+
+    <Fact>
     Public Sub AnOlderSettingsVersionIsRewrittenUnderTheCurrentOneKeepingItsValues()
         settingsFile.loadSettings()
         settingsFile.perPage = 50
