@@ -378,21 +378,21 @@ Public Class frmNewsItem
 
     Private Sub frmNewsItem_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         ' Up opens the picture view through pbEnlarge_Click, and Down shrinks the text.
-        If e.KeyCode = 37 Then 'Keys VK_LEFT
+        If e.KeyCode = Keys.Left Then
             pbPrev_Click(Nothing, Nothing)
 
-        ElseIf e.KeyCode = 39 Then 'Keys VK_RIGHT
+        ElseIf e.KeyCode = Keys.Right Then
             pbNext_Click(Nothing, Nothing)
 
-        ElseIf e.KeyCode = 38 Then 'Keys VK_UP
+        ElseIf e.KeyCode = Keys.Up Then
             'zoom in
             pbEnlarge_Click(Nothing, Nothing)
 
-        ElseIf e.KeyCode = 40 Then ' Keys VK_DOWN
+        ElseIf e.KeyCode = Keys.Down Then
             'zoom out
             pbDislargeText_Click(Nothing, Nothing)
 
-        ElseIf e.KeyCode = 8 Then ' Keys VK_BACK
+        ElseIf e.KeyCode = Keys.Back Then
             pbBack_Click(Nothing, Nothing)
         End If
     End Sub
