@@ -203,8 +203,6 @@ Public Class ZenreLioItemQVGA
     End Sub
 
     Public Overrides Sub Click(ByVal Position As System.Drawing.Point)
-        ThumbRect.ToString()
-
         Dim leftSpacer As Integer
 
         leftSpacer = ZenreLioItem.spacer

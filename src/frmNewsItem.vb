@@ -111,7 +111,7 @@ Public Class frmNewsItem
         Else
             settingsFile.readArticle(storyURL)
             ' Greys the parent's list entry to mark the story as read.
-            DirectCast(frmParent.curItem, ARBOControls.PPC.SliderList.TextItem).TextColor = Color.Gray
+            frmParent.curItem.TextColor = Color.Gray
 
             ' Only the first row of the first table is used.
             imgURL = ds.Tables(0).Rows(0).Item("storyImg")
@@ -162,7 +162,7 @@ Public Class frmNewsItem
 
         If subtitle Then
             ' The subtitle keeps a fixed 8pt italic, whatever the font size setting.
-            retItem.Font() = New Font(lblTitle.Font.ToString, 8, FontStyle.Italic)
+            retItem.Font = New Font(lblTitle.Font.ToString, 8, FontStyle.Italic)
             retItem.TextColor = Color.Gray
         Else
             retItem.Font = Me.sliderList1.Font
@@ -186,13 +186,13 @@ Public Class frmNewsItem
         imgItem.Picture = image
         imgItem.Tag = "img"
 
-        captionItem.Font() = New Font(lblTitle.Font.ToString, 10, FontStyle.Regular)
+        captionItem.Font = New Font(lblTitle.Font.ToString, 10, FontStyle.Regular)
         captionItem.TextColor = Color.White
         captionItem.Alignment = StringAlignment.Center
         captionItem.AutoStretch = True
         captionItem.Text = caption
 
-        titleItem.Font() = New Font(lblTitle.Font.ToString, 12, FontStyle.Regular)
+        titleItem.Font = New Font(lblTitle.Font.ToString, 12, FontStyle.Regular)
         titleItem.TextColor = Color.White
         titleItem.AutoStretch = True
         titleItem.Text = title

@@ -212,7 +212,6 @@ Public Class frmSectionNews
 
             ' The source image is disposed here, so callers must not use it after this call.
             image.Dispose()
-            g.Dispose()
         End Using
         Return resized
     End Function
@@ -238,7 +237,7 @@ Public Class frmSectionNews
         Me.lblLoad.Visible = True
         ' This index counts pager items too, so it can point at a "<< Page" or "Page >>" entry.
         curstory = sliderList1.Items.IndexOf(Item)
-        Dim browsedItm As HeadlineCheckItem = CType(CObj(sliderList1.Items.Item(curstory)), HeadlineCheckItem)
+        Dim browsedItm As HeadlineCheckItem = CType(sliderList1.Items.Item(curstory), HeadlineCheckItem)
         curItem = browsedItm
 
         Dim oldColor As Color = browsedItm.TextColor
@@ -295,7 +294,7 @@ Public Class frmSectionNews
                 curstory = 1
             End If
 
-            curItem = CType(CObj(sliderList1.Items.Item(curstory)), HeadlineCheckItem)
+            curItem = CType(sliderList1.Items.Item(curstory), HeadlineCheckItem)
 
             openStory(CStr(sliderList1.Items.Item(curstory).Tag))
         Else
@@ -315,7 +314,7 @@ Public Class frmSectionNews
                 curstory = sliderList1.Items.Count - 2
             End If
 
-            curItem = CType(CObj(sliderList1.Items.Item(curstory)), HeadlineCheckItem)
+            curItem = CType(sliderList1.Items.Item(curstory), HeadlineCheckItem)
             openStory(CStr(sliderList1.Items.Item(curstory).Tag))
         Else
             closeStory()

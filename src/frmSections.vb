@@ -448,8 +448,7 @@ Public Class frmSections
                 Windows.Forms.Cursor.Current = Cursors.Default
 
                 SliderList2.BeginUpdate()
-                Dim tmpHead As HeadlineCheckItem = item
-                tmpHead.Checked = False
+                item.Checked = False
                 SliderList2.EndUpdate()
                 MessageBox.Show("Cache cleared!")
                 If (settingsFile.offline) Then
@@ -458,8 +457,7 @@ Public Class frmSections
                 End If
             Else
                 SliderList2.BeginUpdate()
-                Dim tmpHead As HeadlineCheckItem = item
-                tmpHead.Checked = False
+                item.Checked = False
                 SliderList2.EndUpdate()
             End If
         End If
