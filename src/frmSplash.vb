@@ -164,7 +164,7 @@ Public Class frmSplash
 
     Private Sub storeHeadlines(ByVal i As Integer)
 
-        Dim cPath As String = settingsFile.cachePath & "c" & "\" & "h"
+        Dim cPath As String = settingsFile.cachePath & "c\h"
 
         If settingsFile.offline Then
             rssDTs(i) = New DataTable("Item")
@@ -253,7 +253,7 @@ Public Class frmSplash
         Dim synImage As Boolean = False
         Dim storyImages As New ArrayList
 
-        Dim cPath As String = settingsFile.cachePath & "c" & "\" & "s"
+        Dim cPath As String = settingsFile.cachePath & "c\s"
 
         For Each RSS As DataTable In rssDTs
             For Each row As DataRow In RSS.Rows

@@ -262,8 +262,7 @@ Module settingsFile
         ' Fixed offsets: day at 0, month at 3, two-digit year at 6, hours at 9, minutes at 12,
         ' seconds at 15. They hold only while each separator is one character. Years are read as
         ' 20yy, so only 2000 to 2099 round-trip.
-        Dim ndt As New DateTime(CInt("20" + dt.Substring(6, 2)), CInt(dt.Substring(3, 2)), CInt(dt.Substring(0, 2)), CInt(dt.Substring(9, 2)), CInt(dt.Substring(12, 2)), CInt(dt.Substring(15, 2)))
-        Return ndt
+        Return New DateTime(CInt("20" + dt.Substring(6, 2)), CInt(dt.Substring(3, 2)), CInt(dt.Substring(0, 2)), CInt(dt.Substring(9, 2)), CInt(dt.Substring(12, 2)), CInt(dt.Substring(15, 2)))
     End Function
 
     Public Function shouldSync() As Boolean
