@@ -109,7 +109,7 @@ Public Class frmSections
 
 #Region "Controls"
 
-    Private Sub pbClose_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbExit.Click
+    Private Sub pbExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbExit.Click
         ' The form is hidden and repainted first, so it is off screen while callCleaner runs.
         ' Cleanup finishes before the application exits.
         Me.Hide()
@@ -485,10 +485,10 @@ Public Class frmSections
         pbAbout.Image = My.Resources.controls_abt
     End Sub
 
-    Private Sub pbClose_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbExit.MouseDown
+    Private Sub pbExit_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbExit.MouseDown
         pbExit.Image = My.Resources.controls_off_press
     End Sub
-    Private Sub pbClose_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbExit.MouseUp
+    Private Sub pbExit_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbExit.MouseUp
         pbExit.Image = My.Resources.controls_off
     End Sub
 
